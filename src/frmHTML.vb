@@ -1,0 +1,5 @@
+''' <summary>
+''' Shown modally by frmHanLan.execFile to display .htm and .html files.
+''' </summary>
+Public Class frmHTML
+End Class
