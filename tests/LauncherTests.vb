@@ -84,7 +84,7 @@ Public Class LauncherTests
     <Fact>
     Public Sub StartShowsTitleAndTheButtonsThatIniSets()
         Dim frm As frmHanLan = Launch("TYPE1=0" & vbLf & "NAME1=Readme" & vbLf & "FILE1=readme.txt" & vbLf &
-                                      "TYPE2=-1" & vbLf & "NAME2=Hidden" & vbLf & "type3=1" & vbLf & "name3=Version" & vbLf &
+                                      "TYPE2=-1" & vbLf & "NAME2=Hidden" & vbLf & "TYPE3=1" & vbLf & "NAME3=Version" & vbLf &
                                       "TYPE4=2" & vbLf & "NAME4=Quit" & vbLf & "TYPE5=-1")
         Assert.Equal("Test Launcher", frm.Text)
         Assert.NotNull(frm.BackgroundImage)
