@@ -156,24 +156,24 @@ Public Class frmHanLan
     'サブ/関数名：changeBtnVisible()
     '機能：ボタンの表示/非表示
     '入力：int - 対象ボタン
-    '　　　int - 表示/非表示
+    '　　　Boolean - 表示/非表示
     '返値：無し
     '機能説明：ボタンの表示/非表示を変える。
     '--------------------------------------------------------------------------------
-    Public Sub changeBtnVisible(ByVal intBtn As Integer, ByVal intVisible As Boolean)
+    Public Sub changeBtnVisible(ByVal intBtn As Integer, ByVal blnVisible As Boolean)
 
         ' Numbers outside 1 to 5 are ignored.
         Select Case intBtn
             Case 1
-                btnCmd1.Visible = intVisible
+                btnCmd1.Visible = blnVisible
             Case 2
-                btnCmd2.Visible = intVisible
+                btnCmd2.Visible = blnVisible
             Case 3
-                btnCmd3.Visible = intVisible
+                btnCmd3.Visible = blnVisible
             Case 4
-                btnCmd4.Visible = intVisible
+                btnCmd4.Visible = blnVisible
             Case 5
-                btnCmd5.Visible = intVisible
+                btnCmd5.Visible = blnVisible
             Case Else
                 'do nothing
         End Select
