@@ -17,11 +17,9 @@ Public Class frmHanLan
     '--------------------------------------------------------------------------------
 
     '定数定義
+    ' TYPEn values: 0 opens FILEn, 1 shows the version, 2 closes the launcher; -1 hides the
+    ' button.
     Private Const CST_EXEFILE As Integer = 0     '実行ファイル
-    ''' <summary>
-    ''' TYPEn values: 0 opens FILEn, 1 shows the version, 2 closes the launcher; -1 hides the
-    ''' button.
-    ''' </summary>
     Private Const CST_SHOWVERSION As Integer = 1 'バージョン情報
     Private Const CST_QUIT As Integer = 2        '終了
 
@@ -81,8 +79,6 @@ Public Class frmHanLan
         'バージョン番号の設定
         intVerMajor = eiHLan.EasyGetVal("APVER_A")
         intVerMinorA = eiHLan.EasyGetVal("APVER_B")
-        ' Str() adds a leading space to non-negative numbers, so 1, 2, 3 shows as " 1, 2. 3" in
-        ' the version message.
         intVerMinorB = eiHLan.EasyGetVal("APVER_C")
 
         'ボタン設定の読み込み
@@ -265,6 +261,8 @@ Public Class frmHanLan
 
                 Case CST_SHOWVERSION
                     'バージョンの表示
+                    ' Str() adds a leading space to non-negative numbers, so 1, 2, 3 shows as " 1, 2. 3" in
+                    ' the version message.
                     strMsg = strTitle & vbNewLine & "Version " & Str(intVerMajor) & "," & Str(intVerMinorA) & "." & Str(intVerMinorB)
 
                     MsgBox(strMsg, MsgBoxStyle.Information, "About")
